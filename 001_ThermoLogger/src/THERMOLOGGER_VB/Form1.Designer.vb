@@ -342,6 +342,7 @@ Partial Class Form1
         'DataGridView1
         '
         Me.DataGridView1.AllowUserToResizeColumns = False
+        Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.AllowUserToResizeRows = False
         Me.DataGridView1.AutoGenerateColumns = False
         Me.DataGridView1.ColumnHeadersHeight = 20

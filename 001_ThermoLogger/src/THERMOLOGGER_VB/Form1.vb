@@ -528,7 +528,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Raised on a serial-port worker thread, so UI changes go through BeginInvoke. Each record is
+    ''' Raised on a serial-port worker thread, so UI changes go through Invoke. Each record is
     ''' 8 bytes, and only whole records are read; a partial tail stays in the buffer for the next
     ''' event. Example: 20 bytes waiting gives loopCnt 2 and leaves 4 bytes.
     ''' </summary>
@@ -624,10 +624,11 @@ Public Class Form1
             hr_dat(logdat_num) = dat_Hr
 
             logLine = dat_Year & "," & dat_Month & "," & dat_Day & "," & dat_Hour & "," & dat_Min & "," & dat_Temp & "," & dat_Hr
-            line = line & logLine & vbNewLine
+            line = logLine & vbNewLine
 
-            ' logdat_num is advanced in AppendLine on the UI thread, not here.
-            Me.BeginInvoke(New AppendLineDelegate(AddressOf AppendLine), New Object() {line})
+            ' logdat_num is advanced in AppendLine on the UI thread; Invoke waits for it, so the next
+            ' record goes into the next slot.
+            Me.Invoke(New AppendLineDelegate(AddressOf AppendLine), New Object() {line})
 
         Next
     End Sub

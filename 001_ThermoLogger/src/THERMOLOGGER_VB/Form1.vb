@@ -725,7 +725,7 @@ Public Class Form1
             Else
                 ToolStripStatusLabel2.Text = ""
                 Dim MESS6 As System.Windows.Forms.DialogResult = MessageBox.Show("データ件数0件です。", "データ読み込み(差分)", MessageBoxButtons.OK)
-                If MESS6 <> System.Windows.Forms.DialogResult.OK Then
+                If MESS6 = System.Windows.Forms.DialogResult.OK Then
                     ReceiveItemEnable()
                     Return
                 End If
@@ -734,7 +734,7 @@ Public Class Form1
             TerminalError = False
             ToolStripStatusLabel2.Text = ""
             Dim MESS6 As System.Windows.Forms.DialogResult = MessageBox.Show("通信渋滞です。", "データ読み込み(差分)", MessageBoxButtons.OK)
-            If MESS6 <> System.Windows.Forms.DialogResult.OK Then
+            If MESS6 = System.Windows.Forms.DialogResult.OK Then
                 ReceiveItemEnable()
                 Return
             End If

@@ -247,9 +247,28 @@ Public Class Form1
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Raised on a serial-port worker thread. The text goes to ReceiveData, which the timers read;
+    ''' a CTR reply goes nowhere else, and record lines go to the batch buffer through Invoke.
+    ''' </summary>
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
-
+        Dim rcv As String = SerialPort1.ReadExisting()
+        ReceiveData = ReceiveData & rcv
+        ' CTR応答は件数のみ
+        If CtrRead Then
+            Exit Sub
+        End If
+        Me.Invoke(New AppendLineDelegate(AddressOf AppendLine), New Object() {rcv})
     End Sub
+
+    Private Sub AppendLine(ByVal rcv As String)
+        ' 受信件数(行数)
+        DataReceiveKonkai += rcv.Split(ControlChars.Lf).Length - 1
+        TextBox2.Text = TextBox2.Text & rcv
+        ToolStripStatusLabel2.Text = "読み込み件数：" & DataReceiveKonkai & "　"
+    End Sub
+
+    Private Delegate Sub AppendLineDelegate(ByVal rcv As String)
 
     Private Sub ToolLogRead1()
         TextBox2.Text = ""

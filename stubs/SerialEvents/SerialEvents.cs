@@ -33,6 +33,7 @@ namespace SerialEvents
         const BindingFlags Fields = BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic;
         static readonly MethodInfo OnDataReceived = typeof(SerialPort).GetMethod("OnDataReceived", Fields, null, new[] { typeof(SerialDataReceivedEventArgs) }, null);
         readonly Dictionary<SerialPort, int> seen = new Dictionary<SerialPort, int>();
+        readonly Dictionary<SerialPort, DateTime> raised = new Dictionary<SerialPort, DateTime>();
 
         public void Start()
         {
@@ -40,7 +41,8 @@ namespace SerialEvents
         }
 
         // A port is raised when bytes wait that differ from what its handler left after the
-        // last event, as the driver signals each new arrival.
+        // last event, as the driver signals each new arrival, and again every half second while
+        // bytes wait, for bytes that arrived while the handler ran.
         void Poll()
         {
             Form[] forms;
@@ -61,13 +63,16 @@ namespace SerialEvents
                     try
                     {
                         int waiting = port.BytesToRead, last;
+                        DateTime at;
                         seen.TryGetValue(port, out last);
-                        if (waiting > 0 && waiting != last)
+                        raised.TryGetValue(port, out at);
+                        if (waiting > 0 && (waiting != last || DateTime.Now - at > TimeSpan.FromSeconds(0.5)))
                         {
                             var e = (SerialDataReceivedEventArgs)Activator.CreateInstance(typeof(SerialDataReceivedEventArgs),
                                 Fields, null, new object[] { SerialData.Chars }, null);
                             OnDataReceived.Invoke(port, new object[] { e });
                             waiting = port.IsOpen ? port.BytesToRead : 0;
+                            raised[port] = DateTime.Now;
                         }
                         seen[port] = waiting;
                     }

@@ -45,6 +45,19 @@ namespace ThermoLoggerDevice
 
         static int Main(string[] args)
         {
+            try
+            {
+                Run(args);
+            }
+            catch (IOException)
+            {
+                // the line was closed
+            }
+            return 0;
+        }
+
+        static void Run(string[] args)
+        {
             records = File.ReadAllLines(args[1]).Where(l => l.Trim() != "").Select(Parse).ToList();
             unread = records.Count;
             input = Console.OpenStandardInput();
@@ -53,7 +66,6 @@ namespace ThermoLoggerDevice
                 RunBytes();
             else
                 RunLines(args[0] == "frames");
-            return 0;
         }
 
         static Record Parse(string line)

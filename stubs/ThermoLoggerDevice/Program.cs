@@ -5,7 +5,7 @@
 // Dialects, taken from the programs that call it:
 //   frames  8-byte binary frames, commands end in CR (001 VB THERMOLOGGER)
 //   text    text lines, commands end in CR LF (002 VB text-log THERMOLOGGER)
-//   bytes   0x05 + command code, short text answers (C# Thermo Logger)
+//   bytes   0x05 + command code, answers are text lines ending in LF (C# Thermo Logger)
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -38,8 +38,8 @@ namespace ThermoLoggerDevice
         static int unread;                       // the newest `unread` records are not yet read by SAR1
         static bool logging = true;
         static int period = 10;
-        static string clockDate = DateTime.Now.ToString("MM/dd/yy", CultureInfo.InvariantCulture);
-        static TimeSpan clockTime = DateTime.Now.TimeOfDay;
+        static string clockDate = "01/01/00";    // the clock runs from this at power-on until set
+        static TimeSpan clockTime = TimeSpan.Zero;
         static DateTime clockSetAt = DateTime.Now;
         static Stream input, output;
 
@@ -187,30 +187,30 @@ namespace ThermoLoggerDevice
                     case 0xBB:
                         Record last = records.LastOrDefault();
                         Send((last == null ? "Temp=-- Hum=--" : "Temp=" + Record.Tenths(last.Temp) + "C Hum=" + Record.Tenths(last.Hr) + "%")
-                            + " " + Status() + "\r\n");
+                            + " " + Status() + "\n");
                         break;
                     case 0xBF:
-                        Send("Service: Records=" + records.Count + " Free=" + (Capacity - records.Count) + " Period=" + period + "\r\n");
+                        Send("Service: Records=" + records.Count + " Free=" + (Capacity - records.Count) + " Period=" + period + "\n");
                         break;
                     case 0x5A:
                         TimeSpan now = clockTime + (DateTime.Now - clockSetAt);
-                        Send("Date=" + clockDate + " Time=" + new DateTime(now.Ticks % TimeSpan.TicksPerDay).ToString("HH:mm:ss") + "\r\n");
+                        Send("Date=" + clockDate + " Time=" + new DateTime(now.Ticks % TimeSpan.TicksPerDay).ToString("HH:mm:ss") + "\n");
                         break;
                     case 0x5F:
-                        Send("Log: Records=" + records.Count + "\r\n" + string.Concat(records.Select(r => r.Line() + "\r\n")));
+                        Send("Log: Records=" + records.Count + "\n" + string.Concat(records.Select(r => r.Line() + "\n")));
                         break;
                     case 0xA1:
                         logging = true;
-                        Send(Status() + "\r\n");
+                        Send(Status() + "\n");
                         break;
                     case 0xA0:
                         logging = false;
-                        Send(Status() + "\r\n");
+                        Send(Status() + "\n");
                         break;
                     case 0xAF:
                         records.Clear();
                         unread = 0;
-                        Send("Memory cleared: " + Status() + "\r\n");
+                        Send("Memory cleared: " + Status() + "\n");
                         break;
                     case 0xA3:
                         var text = new StringBuilder();
@@ -219,16 +219,16 @@ namespace ThermoLoggerDevice
                         int p;
                         if (int.TryParse(text.ToString().Trim(), out p))
                             period = p;
-                        Send("Period set: " + Status() + "\r\n");
+                        Send("Period set: " + Status() + "\n");
                         break;
                     case 0xAB:
                         clockDate = Read(9);
-                        Send("Date set: " + clockDate + "\r\n");
+                        Send("Date set: " + clockDate + "\n");
                         break;
                     case 0xAA:
                         clockTime = TimeSpan.Parse(Read(8), CultureInfo.InvariantCulture);
                         clockSetAt = DateTime.Now;
-                        Send("Time set: " + clockTime + "\r\n");
+                        Send("Time set: " + clockTime + "\n");
                         break;
                 }
             }

@@ -120,7 +120,7 @@ Public Module Ui
     End Sub
 
     ''' <summary>Opens Tool > 設定, chooses a port and presses the button; returns the port it showed first.</summary>
-    Public Function ChoosePort(form As Form, index As Integer, button As String) As Integer
+    Private Function ChoosePort(form As Form, index As Integer, button As String) As Integer
         Click(form, "mnuToolSet")
         Dim dialog = WaitForm("ThermologgerSet")
         Dim shown = OnUi(Function() CType(dialog.Controls("cmbComPort"), ComboBox).SelectedIndex)
@@ -131,6 +131,19 @@ Public Module Ui
         Assert.True(WaitFor(Function() Not dialog.Visible))
         Return shown
     End Function
+
+    ''' <summary>
+    ''' Tool > 設定 opens showing COM1; COM3 and OK make it the port (ComPort 2, the first line of
+    ''' THERMOLOGGER.dat); then it shows COM3, and COM5 with Cancel changes nothing.
+    ''' </summary>
+    Public Sub CheckSettings(form As Form, comPort As Func(Of Integer))
+        Assert.Equal(0, ChoosePort(form, 2, "OK_Button"))
+        Assert.True(WaitFor(Function() File.ReadAllLines("THERMOLOGGER.dat").FirstOrDefault() = "2"))
+        Assert.Equal(2, comPort())
+        Assert.Equal(2, ChoosePort(form, 4, "Cancel_Button"))
+        Assert.Equal("2", File.ReadAllLines("THERMOLOGGER.dat")(0))
+        Assert.Equal(2, comPort())
+    End Sub
 
     ''' <summary>Opens Help > バージョン情報 and returns the title it shows, then presses OK.</summary>
     Public Function AboutTitle(form As Form) As String

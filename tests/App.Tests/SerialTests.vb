@@ -40,34 +40,18 @@ Public Class SerialTests
         Assert.Equal(4, GridLines().Count)
     End Sub
 
-    <Fact>
-    Public Sub PastDayReadsTheLast144RecordsOnceEach()
+    ''' <summary>Past day, past 7 days and all: the last 144, 1008 and 8191 records, once each, negative temperatures included.</summary>
+    <Theory>
+    <InlineData("mnuToolLogRead2", 200, 144)>
+    <InlineData("mnuToolLogRead3", 1100, 1008)>
+    <InlineData("mnuToolLogRead4", 8200, 8191)>
+    Public Sub ReadBringsTheLastRecordsOnceEach(menuItem As String, held As Integer, expected As Integer)
         Start()
-        Dim recs = Records(200)
+        Dim recs = Records(held)
         Connect("frames", recs)
-        Read("mnuToolLogRead2")
-        Assert.Equal(recs.Skip(56), GridLines())
-        Assert.Equal(recs.Skip(56), BufferLines())
-    End Sub
-
-    <Fact>
-    Public Sub Past7DaysReadsTheLast1008Records()
-        Start()
-        Dim recs = Records(1100)
-        Connect("frames", recs)
-        Read("mnuToolLogRead3")
-        Assert.Equal(recs.Skip(92), GridLines())
-        Assert.Equal(recs.Skip(92), BufferLines())
-    End Sub
-
-    <Fact>
-    Public Sub AllReadsAtMost8191Records()
-        Start()
-        Dim recs = Records(8200)
-        Connect("frames", recs)
-        Read("mnuToolLogRead4")
-        Assert.Equal(recs.Skip(9), GridLines())
-        Assert.Equal(recs.Skip(9), BufferLines())
+        Read(menuItem)
+        Assert.Equal(recs.Skip(held - expected), GridLines())
+        Assert.Equal(recs.Skip(held - expected), BufferLines())
     End Sub
 
     <Fact>

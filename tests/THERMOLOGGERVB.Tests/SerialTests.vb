@@ -17,28 +17,16 @@ Public Class SerialTests
         Assert.Equal(Text(Records(3)) & "old" & vbCrLf, Log())
     End Sub
 
-    <Fact>
-    Public Sub PastDayBringsTheLast144Lines()
+    ''' <summary>Past day, past 7 days and all: the last 144, 1008 and 8191 lines, once each, in front of the log.</summary>
+    <Theory>
+    <InlineData("mnuToolLogRead2", 200, 144)>
+    <InlineData("mnuToolLogRead3", 1100, 1008)>
+    <InlineData("mnuToolLogRead4", 8200, 8191)>
+    Public Sub ReadBringsTheLastLines(menuItem As String, held As Integer, expected As Integer)
         Start()
-        Connect(Records(200))
-        Read("mnuToolLogRead2")
-        Assert.Equal(Text(Records(200).Skip(56)), Log())
-    End Sub
-
-    <Fact>
-    Public Sub Past7DaysBringsTheLast1008Lines()
-        Start()
-        Connect(Records(1100))
-        Read("mnuToolLogRead3")
-        Assert.Equal(Text(Records(1100).Skip(92)), Log())
-    End Sub
-
-    <Fact>
-    Public Sub AllBringsAtMost8191Lines()
-        Start()
-        Connect(Records(8200))
-        Read("mnuToolLogRead4")
-        Assert.Equal(Text(Records(8200).Skip(9)), Log())
+        Connect(Records(held))
+        Read(menuItem)
+        Assert.Equal(Text(Records(held).Skip(held - expected)), Log())
     End Sub
 
     <Fact>

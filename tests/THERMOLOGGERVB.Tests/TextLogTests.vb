@@ -31,12 +31,7 @@ Public Class TextLogTests
     <Fact>
     Public Sub SettingsOkKeepsThePortAndCancelChangesNothing()
         Start()
-        Assert.Equal(0, ChoosePort(form, 2, "OK_Button"))
-        Assert.True(WaitFor(Function() File.ReadAllLines("THERMOLOGGER.dat").FirstOrDefault() = "2"))
-        Assert.Equal(2, form.ComPort)
-        Assert.Equal(2, ChoosePort(form, 4, "Cancel_Button"))
-        Assert.Equal("2", File.ReadAllLines("THERMOLOGGER.dat")(0))
-        Assert.Equal(2, form.ComPort)
+        CheckSettings(form, Function() form.ComPort)
     End Sub
 
     <Fact>

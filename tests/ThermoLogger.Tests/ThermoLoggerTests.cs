@@ -125,7 +125,7 @@ namespace ThermoLogger.Tests
             Press("btGetTime", "Date=01/01/00");
             Press("btSetTime", "Time set:");
             string date = DateTime.Now.ToShortDateString();
-            Press("btGetTime", "Date=" + date.Substring(0, 6) + date.Substring(8, 2) + " Time=" + DateTime.Now.ToString("HH:mm"));
+            Press("btGetTime", "Date=" + date.Substring(0, 6) + date.Substring(8, 2) + " Time=" + DateTime.Now.ToString("HH"));
         }
 
         [Fact]

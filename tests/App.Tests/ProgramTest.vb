@@ -11,7 +11,6 @@ Public MustInherit Class ProgramTest
 
     Protected Sub New()
         File.WriteAllText("THERMOLOGGER.dat", "")
-        File.WriteAllText("THERMOLOGGER.log", "")
     End Sub
 
     ''' <summary>Starts the program with this THERMOLOGGER.log and waits for its load timer.</summary>
@@ -38,13 +37,9 @@ Public MustInherit Class ProgramTest
         Return CType(form.Controls.Find("StatusStrip1", True)(0), StatusStrip).Items("ToolStripStatusLabel1").Text
     End Function
 
-    Protected Function Grid() As DataGridView
-        Return CType(form.Controls.Find("DataGridView1", True)(0), DataGridView)
-    End Function
-
     ''' <summary>The grid's rows as CSV lines.</summary>
     Protected Function GridLines() As List(Of String)
-        Return OnUi(Function() Grid().Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value, CultureInfo.InvariantCulture)))).ToList())
+        Return OnUi(Function() CType(form.Controls.Find("DataGridView1", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value, CultureInfo.InvariantCulture)))).ToList())
     End Function
 
     ''' <summary>The hidden CSV buffer that Save, Save As and Exit write, as lines.</summary>

@@ -19,7 +19,7 @@ namespace ThermoLogger.Tests
     {
         static Control marshal;
         static readonly string[] records = { "2026,12,1,0,0,-2.5,45", "2026,12,1,0,10,-2.4,45.1", "2026,12,1,0,20,0.5,46" };
-        readonly Process device;
+        Process device;
         readonly Form1 form;
 
         public ThermoLoggerTests()
@@ -33,7 +33,14 @@ namespace ThermoLogger.Tests
                 ready.WaitOne();
                 new SerialEvents.Watcher().Start();
             }
-            File.WriteAllLines("records.csv", records);
+            StartDevice(records);
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.GetFullPath("registry"));
+            form = OnUi(() => { var f = new Form1(); f.Show(); return f; });
+        }
+
+        void StartDevice(string[] deviceRecords)
+        {
+            File.WriteAllLines("records.csv", deviceRecords);
             File.Delete("COM1");
             string root = Directory.GetCurrentDirectory();
             while (!Directory.Exists(Path.Combine(root, "stubs")))
@@ -41,15 +48,18 @@ namespace ThermoLogger.Tests
             device = Process.Start(new ProcessStartInfo("bash", string.Join(" ", Path.Combine(root, "stubs", "start-device.sh"), Directory.GetCurrentDirectory(), "bytes", "records.csv")) { UseShellExecute = false });
             Assert.True(WaitFor(() => File.Exists("COM1")));
             Thread.Sleep(300);
-            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.GetFullPath("registry"));
-            form = OnUi(() => { var f = new Form1(); f.Show(); return f; });
+        }
+
+        void StopDevice()
+        {
+            device.Kill();
+            device.WaitForExit();
         }
 
         public void Dispose()
         {
             OnUi(() => { foreach (Form f in Application.OpenForms.Cast<Form>().ToArray()) f.Close(); return 0; });
-            device.Kill();
-            device.WaitForExit();
+            StopDevice();
         }
 
         static T OnUi<T>(Func<T> f) => (T)marshal.Invoke(f);
@@ -83,6 +93,16 @@ namespace ThermoLogger.Tests
             Assert.True(OnUi(() => Find<GroupBox>("gbAll").Enabled));
         }
 
+        /// <summary>Waits for a message box, presses OK and returns its text.</summary>
+        string AnswerOk()
+        {
+            Form box = null;
+            Assert.True(WaitFor(() => (box = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.GetType().Name == "MessageBoxForm" && f.Visible)) != null));
+            string text = (string)box.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(box);
+            OnUi(() => { box.Controls.OfType<Button>().First().PerformClick(); return 0; });
+            return text;
+        }
+
         void ClearLog() => OnUi(() => { Find<Button>("btClrLog").PerformClick(); return 0; });
 
         [Fact]
@@ -99,6 +119,16 @@ namespace ThermoLogger.Tests
             OnUi(() => { Find<Button>("btConnect").PerformClick(); return 0; });
             Assert.False(OnUi(() => Find<GroupBox>("gbAll").Enabled));
             Assert.Equal("Connect", OnUi(() => Find<Button>("btConnect").Text));
+        }
+
+        [Fact]
+        public void ConnectToAnAbsentPortShowsTheErrorAndStaysDisconnected()
+        {
+            File.Delete("COM1");
+            marshal.BeginInvoke((Action)(() => Find<Button>("btConnect").PerformClick()));
+            Assert.NotEmpty(AnswerOk());
+            Assert.Equal("Connect", OnUi(() => Find<Button>("btConnect").Text));
+            Assert.False(OnUi(() => Find<GroupBox>("gbAll").Enabled));
         }
 
         [Fact]
@@ -137,6 +167,36 @@ namespace ThermoLogger.Tests
             ClearLog();
             Press("btGetLog", "Log: Records=0");
             Assert.DoesNotContain("2026", Log());
+        }
+
+        [Fact]
+        public void GetLogKeepsEveryLineOfALongLog()
+        {
+            string[] many = Enumerable.Range(0, 3000).Select(i => new DateTime(2026, 12, 1).AddMinutes(10 * i)).Select(t => string.Join(",", t.Year, t.Month, t.Day, t.Hour, t.Minute, "1.5", "45")).ToArray();
+            StopDevice();
+            StartDevice(many);
+            Press("btConnect", "Records=3000");
+            ClearLog();
+            Press("btGetLog", many.Last());
+            Assert.Equal("Log: Records=3000\n" + string.Join("\n", many) + "\n", Log());
+        }
+
+        /// <summary>A culture whose short date has a two-digit year: the date still goes out as day, month and year.</summary>
+        [Fact]
+        public void SetTimeUnderAShortDateCulture()
+        {
+            Connect();
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("be-BY");
+            try
+            {
+                Press("btSetTime", "Time set:");
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
+            Press("btGetTime", "Date=" + DateTime.Now.ToString("dd.MM.yy"));
         }
 
         [Fact]

@@ -69,8 +69,12 @@ namespace ThermoLogger
             {
                 timerCount = 0;
                 // Text is appended to the log, so earlier replies are kept until Clear is pressed.
-                richLog.Text += receivedBuffer;
-                receivedBuffer = "";
+                // The lock keeps text that arrives meanwhile from being cleared unseen.
+                lock (receivedLock)
+                {
+                    richLog.Text += receivedBuffer;
+                    receivedBuffer = "";
+                }
             }
             else if (timerCount == 1)
             {
@@ -129,6 +133,7 @@ namespace ThermoLogger
                 // записываем их в массив, то есть получаем список портов в виде строк
                 comPortsToReturn[i] = (string)key.GetValue(values[i]);
             }
+            key.Close();
             return comPortsToReturn;
         }
 
@@ -154,19 +159,26 @@ namespace ThermoLogger
         {
             //установка параметров серийного порта
             serialPort.BaudRate = 115200;
-            // The port name is taken from the combo box text, so a name typed by hand is used as
-            // entered.
-            serialPort.PortName = cbPorts.Text.ToString();
-            serialPort.DataBits = 8;
-            serialPort.Parity = Parity.None;
-            serialPort.DtrEnable = true;
-            serialPort.RtsEnable = true;
-
-            // The timer starts before Open. If Open throws, the timer is left running.
-            timer.Enabled = true;
-            if (!serialPort.IsOpen) // если порт НЕ открыт 
+            try  // пробуем всё это выполнить, а если не получается...
             {
-                serialPort.Open();  // то открываем
+                // The port name is taken from the combo box text, so a name typed by hand is used as
+                // entered. An empty, absent or busy port throws and leaves the port closed.
+                serialPort.PortName = cbPorts.Text.ToString();
+                serialPort.DataBits = 8;
+                serialPort.Parity = Parity.None;
+                serialPort.DtrEnable = true;
+                serialPort.RtsEnable = true;
+
+                // The timer starts before Open. If Open throws, the timer is left running.
+                timer.Enabled = true;
+                if (!serialPort.IsOpen) // если порт НЕ открыт 
+                {
+                    serialPort.Open();  // то открываем
+                }
+            }
+            catch (Exception e)
+            { // выводим сообщение об ошибке
+                MessageBox.Show(e.Message);
             }
             // The return value reports the actual port state, not whether the call succeeded.
             return serialPort.IsOpen; // станет true, если ранее всё выполнилось без ошибок
@@ -201,6 +213,7 @@ namespace ThermoLogger
         OnReceiveData. Создадим его: 
         */
         string receivedBuffer = "";
+        readonly object receivedLock = new object();
         private void OnReceiveData(object sender, SerialDataReceivedEventArgs e)
         {
             // вызывается, когда данные приходят в порт
@@ -208,7 +221,8 @@ namespace ThermoLogger
             {  
                 // ReadExisting returns only what has arrived so far. One reply can therefore come
                 // in over several events and is joined here.
-                receivedBuffer += serialPort.ReadExisting();
+                lock (receivedLock)
+                    receivedBuffer += serialPort.ReadExisting();
             }
             catch (Exception ee)
             { // выводим сообщение об ошибке
@@ -394,7 +408,10 @@ namespace ThermoLogger
             byte [] arrb = new byte [12];
             // The date packet is the address, the code, characters 0 to 5 of the short date
             // string, then characters 8 and 9. With 11 bytes written, byte 10 goes out as 0.
-            buffer = DateTime.Now.ToShortDateString();
+            // The culture's short date pattern is taken with two-digit day and month and a
+            // four-digit year, so the string is always ten characters long.
+            buffer = DateTime.Now.ToString(System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
+                .Replace("dd", "d").Replace("d", "dd").Replace("MM", "M").Replace("M", "MM").Replace("yyyy", "yy").Replace("yy", "yyyy"));
             
             arrb[0] = ContrAddr;
             arrb[1] = setDate;

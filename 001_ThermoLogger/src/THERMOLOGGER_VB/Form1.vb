@@ -37,6 +37,7 @@ Public Class Form1
     Public logbufMAXKensuu As Integer                              ' ログデータ読み込みMAX件数
     Public logdat_num As Integer                                   ' ログ件数
     Public logdat_num_dispbak As Integer                           ' 古いログ件数
+    Private logLoaded As Boolean                                   ' 起動時のログ読み込み完了
 
     'ヘルプファイル
     Private helpFileName As String = "THERMOLOGGER.html"
@@ -54,6 +55,7 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("DATAファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.Close()
+            Return
         End Try
 
         Dim jyou_line As String                                    ' jyou行単位データバッファ
@@ -106,6 +108,7 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("ログファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.Close()
+            Return
         End Try
 
         Dim Log_comma As String = ","
@@ -122,32 +125,37 @@ Public Class Form1
         DataLogSet.DataTable1.Clear()
 
         ' LOGデータをArray変数に割り付ける
-        Using sr As New System.IO.StreamReader(logPath, System.Text.Encoding.Default)
-            ' Each line must hold seven comma-separated fields: year, month, day, hour, minute,
-            ' temperature, humidity. A line with fewer fields or non-numeric text throws.
-            Do While sr.Peek() >= 0
+        Try
+            Using sr As New System.IO.StreamReader(logPath, System.Text.Encoding.Default)
+                ' Each line must hold seven comma-separated fields: year, month, day, hour, minute,
+                ' temperature, humidity. A line with fewer fields or non-numeric text ends the load
+                ' there; the rows before it stay, and the buffer below still holds the whole file.
+                Do While sr.Peek() >= 0
 
-                ' LogデータをArray変数に割り付ける
-                a_line = sr.ReadLine
-                result = a_line.Split(Log_delim)
-                year_dat(logdat_num) = CInt(result(0))
-                month_dat(logdat_num) = CInt(result(1))
-                day_dat(logdat_num) = CInt(result(2))
-                hour_dat(logdat_num) = CInt(result(3))
-                min_dat(logdat_num) = CInt(result(4))
-                temp_dat(logdat_num) = Single.Parse(result(5))
-                hr_dat(logdat_num) = Single.Parse(result(6))
+                    ' LogデータをArray変数に割り付ける
+                    a_line = sr.ReadLine
+                    result = a_line.Split(Log_delim)
+                    year_dat(logdat_num) = CInt(result(0))
+                    month_dat(logdat_num) = CInt(result(1))
+                    day_dat(logdat_num) = CInt(result(2))
+                    hour_dat(logdat_num) = CInt(result(3))
+                    min_dat(logdat_num) = CInt(result(4))
+                    temp_dat(logdat_num) = Single.Parse(result(5))
+                    hr_dat(logdat_num) = Single.Parse(result(6))
 
-                ' At the limit the counter stops, so any further lines overwrite the last array
-                ' slot and are not added to the grid.
-                If logdat_num < logbufMAXKensuu Then
-                    '　DataGridView1へのデータ追加
-                    Me.DataLogSet.DataTable1.AddDataTable1Row(CInt(result(0)), CInt(result(1)), CInt(result(2)), CInt(result(3)), CInt(result(4)), CSng(result(5)), CSng(result(6)))
-                    logdat_num = logdat_num + 1
-                End If
-            Loop
-            sr.Close()
-        End Using
+                    ' At the limit the counter stops, so any further lines overwrite the last array
+                    ' slot and are not added to the grid.
+                    If logdat_num < logbufMAXKensuu Then
+                        '　DataGridView1へのデータ追加
+                        Me.DataLogSet.DataTable1.AddDataTable1Row(CInt(result(0)), CInt(result(1)), CInt(result(2)), CInt(result(3)), CInt(result(4)), CSng(result(5)), CSng(result(6)))
+                        logdat_num = logdat_num + 1
+                    End If
+                Loop
+                sr.Close()
+            End Using
+        Catch ex As Exception
+            MessageBox.Show("ログファイルが読み込めません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
 
         '　バッファへのデータ追加
         Using logsr As New System.IO.StreamReader(logPath, System.Text.Encoding.Default)
@@ -156,6 +164,7 @@ Public Class Form1
             Me.TextBox1.Text = logsr.ReadToEnd()
             logsr.Close()
         End Using
+        logLoaded = True
 
         ' ステータスバー
         Me.ToolStripStatusLabel1.Text = ""
@@ -418,28 +427,38 @@ Public Class Form1
             logdat_num = 0
 
             ' LOGデータをArray変数に割り付ける
-            Using sr As New System.IO.StreamReader(OpenFileDialog1.FileName, System.Text.Encoding.Default)
-                Do While sr.Peek() >= 0
+            Try
+                Using sr As New System.IO.StreamReader(OpenFileDialog1.FileName, System.Text.Encoding.Default)
+                    Do While sr.Peek() >= 0
 
-                    ' LogデータをArray変数に割り付ける
-                    a_line = sr.ReadLine
-                    result = a_line.Split(Log_delim)
-                    year_dat(logdat_num) = CInt(result(0))
-                    month_dat(logdat_num) = CInt(result(1))
-                    day_dat(logdat_num) = CInt(result(2))
-                    hour_dat(logdat_num) = CInt(result(3))
-                    min_dat(logdat_num) = CInt(result(4))
-                    temp_dat(logdat_num) = Single.Parse(result(5))
-                    hr_dat(logdat_num) = Single.Parse(result(6))
+                        ' LogデータをArray変数に割り付ける
+                        a_line = sr.ReadLine
+                        result = a_line.Split(Log_delim)
+                        year_dat(logdat_num) = CInt(result(0))
+                        month_dat(logdat_num) = CInt(result(1))
+                        day_dat(logdat_num) = CInt(result(2))
+                        hour_dat(logdat_num) = CInt(result(3))
+                        min_dat(logdat_num) = CInt(result(4))
+                        temp_dat(logdat_num) = Single.Parse(result(5))
+                        hr_dat(logdat_num) = Single.Parse(result(6))
 
-                    If logdat_num < logbufMAXKensuu Then
-                        '　DataGridView1へのデータ追加
-                        Me.DataLogSet.DataTable1.AddDataTable1Row(CInt(result(0)), CInt(result(1)), CInt(result(2)), CInt(result(3)), CInt(result(4)), CSng(result(5)), CSng(result(6)))
-                        logdat_num = logdat_num + 1
-                    End If
-                Loop
-                sr.Close()
-            End Using
+                        If logdat_num < logbufMAXKensuu Then
+                            '　DataGridView1へのデータ追加
+                            Me.DataLogSet.DataTable1.AddDataTable1Row(CInt(result(0)), CInt(result(1)), CInt(result(2)), CInt(result(3)), CInt(result(4)), CSng(result(5)), CSng(result(6)))
+                            logdat_num = logdat_num + 1
+                        End If
+                    Loop
+                    sr.Close()
+                End Using
+            Catch ex As Exception
+                ' Not a log: the emptied log stays a new one, so Save asks for a path.
+                Me.DataLogSet.DataTable1.Clear()
+                logdat_num = 0
+                FileName = newFileName
+                Me.Text = title + " : " + newFileName
+                MessageBox.Show("ファイルが読み込めません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Return
+            End Try
 
             '　バッファへのデータ追加
             Using logsr As New System.IO.StreamReader(OpenFileDialog1.FileName, System.Text.Encoding.Default)
@@ -510,9 +529,11 @@ Public Class Form1
 
     ''' <summary>
     ''' Writes the hidden CSV buffer to THERMOLOGGER.log so Initialise_Timer1_Tick reloads it at the
-    ''' next start. Called from both the Exit menu and FormClosing.
+    ''' next start. Called from both the Exit menu and FormClosing. Until the startup load has filled
+    ''' the buffer, the file is left as it is.
     ''' </summary>
     Private Sub FileExit()
+        If Not logLoaded Then Return
         Using wr As New System.IO.StreamWriter(logPath, False, System.Text.Encoding.Default)
             wr.Write(Me.TextBox1.Text)
             wr.Close()
@@ -520,7 +541,9 @@ Public Class Form1
     End Sub
 
     Private Sub EditCopy()
-        System.Windows.Forms.Clipboard.SetDataObject(DataGridView1.GetClipboardContent)
+        ' Nothing selected gives no content, and the clipboard stays as it is.
+        Dim content As DataObject = DataGridView1.GetClipboardContent
+        If content IsNot Nothing Then System.Windows.Forms.Clipboard.SetDataObject(content)
     End Sub
 
     Private Sub EditSelectAll()
@@ -893,11 +916,12 @@ Public Class Form1
         If MESS6 = System.Windows.Forms.DialogResult.No Then Return
 
         SerialPort1.DiscardInBuffer()
-        ' Only the text buffer is cleared here; grid rows and arrays stay until New or Open.
-        Me.TextBox1.Text = ""
         Try
             SerialPort1.Write("ERASE" + nlTransmit)
+            ' Only the text buffer is cleared here; grid rows and arrays stay until New or Open.
+            Me.TextBox1.Text = ""
         Catch ex As Exception
+            MessageBox.Show("EEPROMデータを消去できません。", "EEPROM データ完全消去", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 

@@ -25,6 +25,8 @@ Public Class Form1
 
 
     Private logPath As String = My.Application.Info.DirectoryPath & "\" & "THERMOLOGGER.log"
+    ' Set once Form1_Load has read the log; FileExit writes the log only after that.
+    Private logLoaded As Boolean
 
     Private helpFileName As String = "THERMOLOGGER.html"
 
@@ -45,6 +47,7 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("DATAファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Me.Close()
+            Exit Sub
         End Try
 
         'データファイル読み込み
@@ -75,12 +78,14 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("ログファイルが作成できません。", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Me.Close()
+            Exit Sub
         End Try
 
         'ログファイル読み込み
         Using sr1 As New StreamReader(logPath, System.Text.Encoding.GetEncoding("shift-jis"))
             TextBox1.Text = sr1.ReadToEnd()
         End Using
+        logLoaded = True
 
         ToolStripStatusLabel1.Text = ""
         ToolStripStatusLabel2.Text = ""
@@ -242,6 +247,8 @@ Public Class Form1
     Private Sub FileExit()
         ' Overwrites the log file (append is False) with the whole text box. Exit from the menu
         ' runs this and then Close, which raises FormClosing, so the same text is written twice.
+        ' A load that stopped before reading the log leaves the file as it is.
+        If Not logLoaded Then Exit Sub
         Using sw As New System.IO.StreamWriter(logPath, False, System.Text.Encoding.GetEncoding("shift-jis"))
             sw.Write(TextBox1.Text)
         End Using
@@ -287,15 +294,17 @@ Public Class Form1
             SerialPort1.Write("CTR" & nlTransmit)
             ToolLogRead1_Timer1.Enabled = True
         Catch ex As Exception
+            CtrRead = False
+            MessageBox.Show("通信渋滞です。", "データ読み込み(差分)", MessageBoxButtons.OK)
         End Try
     End Sub
 
     Private Sub ToolLogRead1_Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolLogRead1_Timer1.Tick
         ToolLogRead1_Timer1.Enabled = False
         CtrRead = False
-        If ReceiveData <> "" Then
+        If ReceiveData <> "" AndAlso IsNumeric(Mid(ReceiveData, 5, 4)) Then
             ' Characters 5 to 8 of the reply, counted from 1, give the count. For example "0012"
-            ' there gives 12. Non-numeric text there makes CInt throw.
+            ' there gives 12. A reply without a number there is taken as no answer.
             DataKensuu = CInt(Mid(ReceiveData, 5, 4))
             Dim result As DialogResult = MessageBox.Show("差分件数は" & DataKensuu & "件です。" & ControlChars.CrLf & "読み込みますか?", "データ読み込み(差分)", MessageBoxButtons.YesNo)
             If result = DialogResult.No Then
@@ -332,6 +341,8 @@ Public Class Form1
             ' If no reply arrives within 3 s, the busy message is shown.
             ToolLogRead1_Timer2.Enabled = True
         Catch ex As Exception
+            DispRenew_Timer1.Enabled = False
+            MessageBox.Show("通信渋滞です。", "データ読み込み(差分)", MessageBoxButtons.OK)
         End Try
     End Sub
 
@@ -364,6 +375,8 @@ Public Class Form1
             SerialPort1.Write("SAR2" & nlTransmit)
             ToolLogRead2_Timer1.Enabled = True
         Catch ex As Exception
+            DispRenew_Timer1.Enabled = False
+            MessageBox.Show("通信渋滞です。", "データ読み込み(過去1日)", MessageBoxButtons.OK)
         End Try
     End Sub
 
@@ -394,6 +407,8 @@ Public Class Form1
             SerialPort1.Write("SAR3" & nlTransmit)
             ToolLogRead3_Timer1.Enabled = True
         Catch ex As Exception
+            DispRenew_Timer1.Enabled = False
+            MessageBox.Show("通信渋滞です。", "データ読み込み(過去7日)", MessageBoxButtons.OK)
         End Try
     End Sub
 
@@ -424,6 +439,8 @@ Public Class Form1
             SerialPort1.Write("SAR4" & nlTransmit)
             ToolLogRead4_Timer1.Enabled = True
         Catch ex As Exception
+            DispRenew_Timer1.Enabled = False
+            MessageBox.Show("通信渋滞です。", "データ読み込み(全件)", MessageBoxButtons.OK)
         End Try
     End Sub
 

@@ -29,6 +29,19 @@ Public Class SerialTests
         Assert.Equal(Text(Records(held).Skip(held - expected)), Log())
     End Sub
 
+    ''' <summary>A logger that answers the count query with a reply that holds no count.</summary>
+    <Fact>
+    Public Sub DifferentialReadOfAReplyWithoutACountReportsNoAnswer()
+        Start()
+        IO.File.Delete("COM1")
+        device = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=COM1 SYSTEM:'read c; echo NG; sleep 9'") With {.UseShellExecute = False})
+        Assert.True(WaitFor(Function() IO.File.Exists("COM1")))
+        Click(form, "mnuFileConnect")
+        Assert.True(WaitFor(Function() Not Item(form, "mnuFileConnect").Enabled))
+        Click(form, "mnuToolLogRead1")
+        Assert.Equal("通信渋滞です。", Answer("OK"))
+    End Sub
+
     <Fact>
     Public Sub PastDayFromAnEmptyLoggerReportsNoAnswer()
         Start()

@@ -10,6 +10,22 @@ Public Class TextLogTests
         Assert.Equal("2026,12,1,0,0,-25,5" & vbCrLf & "温湿度ログ" & vbCrLf, Log())
     End Sub
 
+    ''' <summary>A data file that cannot be made (a folder in its place): the message, the window closes, the log stays.</summary>
+    <Fact>
+    Public Sub StartWithoutADataFileClosesAndKeepsTheLog()
+        File.WriteAllText("THERMOLOGGER.log", "温湿度ログ" & vbCrLf, ShiftJis)
+        File.Delete("THERMOLOGGER.dat")
+        Directory.CreateDirectory("THERMOLOGGER.dat")
+        Try
+            Dim started = Task.Run(Function() StartForm1(GetType(THERMOLOGGER_VB.Form1).Assembly))
+            Assert.Equal("DATAファイルが作成できません。", Answer("OK"))
+            Assert.True(started.Wait(20000) AndAlso started.Result.IsDisposed)
+        Finally
+            Directory.Delete("THERMOLOGGER.dat")
+        End Try
+        Assert.Equal(ShiftJis.GetBytes("温湿度ログ" & vbCrLf), File.ReadAllBytes("THERMOLOGGER.log"))
+    End Sub
+
     <Fact>
     Public Sub NewLogAsksAndYesEmptiesTheLog()
         Start("2026,12,1,0,0,-25,5" & vbCrLf)

@@ -48,6 +48,22 @@ Public Module Ui
                     End Function)
     End Function
 
+    ''' <summary>
+    ''' Starts Form1 with a folder in place of THERMOLOGGER.dat, so the data file cannot be made,
+    ''' and checks the message and that the window closes.
+    ''' </summary>
+    Public Sub StartWithoutADataFile(program As Assembly)
+        File.Delete("THERMOLOGGER.dat")
+        Directory.CreateDirectory("THERMOLOGGER.dat")
+        Try
+            Dim started = Tasks.Task.Run(Function() StartForm1(program))
+            Assert.Equal("DATAファイルが作成できません。", Answer("OK"))
+            Assert.True(started.Wait(20000) AndAlso started.Result.IsDisposed)
+        Finally
+            Directory.Delete("THERMOLOGGER.dat")
+        End Try
+    End Sub
+
     ''' <summary>Closes every open form, as the user closing the program.</summary>
     Public Sub CloseAll()
         OnUi(Sub()

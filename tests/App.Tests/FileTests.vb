@@ -15,15 +15,7 @@ Public Class FileTests
     <Fact>
     Public Sub StartWithoutADataFileClosesAndKeepsTheLog()
         File.WriteAllLines("THERMOLOGGER.log", Records(2))
-        File.Delete("THERMOLOGGER.dat")
-        Directory.CreateDirectory("THERMOLOGGER.dat")
-        Try
-            Dim started = Task.Run(Function() StartForm1(GetType(THERMOLOGGER_VB.Form1).Assembly))
-            Assert.Equal("DATAファイルが作成できません。", Answer("OK"))
-            Assert.True(started.Wait(20000) AndAlso started.Result.IsDisposed)
-        Finally
-            Directory.Delete("THERMOLOGGER.dat")
-        End Try
+        StartWithoutADataFile(GetType(THERMOLOGGER_VB.Form1).Assembly)
         Assert.Equal(Records(2), File.ReadAllLines("THERMOLOGGER.log"))
     End Sub
 

@@ -14,15 +14,7 @@ Public Class TextLogTests
     <Fact>
     Public Sub StartWithoutADataFileClosesAndKeepsTheLog()
         File.WriteAllText("THERMOLOGGER.log", "温湿度ログ" & vbCrLf, ShiftJis)
-        File.Delete("THERMOLOGGER.dat")
-        Directory.CreateDirectory("THERMOLOGGER.dat")
-        Try
-            Dim started = Task.Run(Function() StartForm1(GetType(THERMOLOGGER_VB.Form1).Assembly))
-            Assert.Equal("DATAファイルが作成できません。", Answer("OK"))
-            Assert.True(started.Wait(20000) AndAlso started.Result.IsDisposed)
-        Finally
-            Directory.Delete("THERMOLOGGER.dat")
-        End Try
+        StartWithoutADataFile(GetType(THERMOLOGGER_VB.Form1).Assembly)
         Assert.Equal(ShiftJis.GetBytes("温湿度ログ" & vbCrLf), File.ReadAllBytes("THERMOLOGGER.log"))
     End Sub
 

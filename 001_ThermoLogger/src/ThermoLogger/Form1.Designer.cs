@@ -177,7 +177,7 @@ namespace ThermoLogger
             this.tbPeriod.Size = new System.Drawing.Size(62, 20);
             this.tbPeriod.TabIndex = 10;
             this.tbPeriod.Text = "10";
-            this.tbPeriod.TextChanged += new System.EventHandler(this.textBox1_TextChanged);
+            this.tbPeriod.TextChanged += new System.EventHandler(this.tbPeriod_TextChanged);
             // 
             // btPeriodSet
             // 

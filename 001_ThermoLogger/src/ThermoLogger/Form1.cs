@@ -123,7 +123,7 @@ namespace ThermoLogger
             // If the key is missing, which can happen when no serial device was ever present, an
             // empty array is returned and the combo box stays empty.
             if (key == null)
-                return ((new List<string>())).ToArray();
+                return new string[0];
 
             // Each value name is a device path; the value data holds the port name such as "COM3".
             string[] values = key.GetValueNames();
@@ -163,7 +163,7 @@ namespace ThermoLogger
             {
                 // The port name is taken from the combo box text, so a name typed by hand is used as
                 // entered. An empty, absent or busy port throws and leaves the port closed.
-                serialPort.PortName = cbPorts.Text.ToString();
+                serialPort.PortName = cbPorts.Text;
                 serialPort.DataBits = 8;
                 serialPort.Parity = Parity.None;
                 serialPort.DtrEnable = true;
@@ -263,7 +263,7 @@ namespace ThermoLogger
 
         }
 
-        private void textBox1_TextChanged(object sender, EventArgs e)
+        private void tbPeriod_TextChanged(object sender, EventArgs e)
         {
 
         }

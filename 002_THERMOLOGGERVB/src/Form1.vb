@@ -156,7 +156,7 @@ Public Class Form1
     Private Sub FileConnect()
         'COMポートのオープン
         If ComPort = -1 Then
-            Dim result As DialogResult = MessageBox.Show("COMポートを設定してください。", "接続", MessageBoxButtons.OK)
+            MessageBox.Show("COMポートを設定してください。", "接続", MessageBoxButtons.OK)
             Exit Sub
         Else
             ' The index is the port number minus one, for example 4 gives COM5. A value outside 0

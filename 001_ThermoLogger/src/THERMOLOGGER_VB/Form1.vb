@@ -253,7 +253,7 @@ Public Class Form1
         ' -1 means no port has been chosen. Values 0 to 19 map to COM1 to COM20; any other value
         ' leaves PortName as it was.
         If ComPort = -1 Then
-            Dim dlg As System.Windows.Forms.DialogResult = MessageBox.Show("COMポートを設定してください。", "接続", MessageBoxButtons.OK)
+            MessageBox.Show("COMポートを設定してください。", "接続", MessageBoxButtons.OK)
             Return
         End If
 
@@ -365,13 +365,13 @@ Public Class Form1
         Dim log_cnt As Integer
         ' Runs to logdat_num inclusive, one slot past the last record.
         For log_cnt = 0 To logdat_num
-            year_dat(log_cnt) = CInt(0)
-            month_dat(log_cnt) = CInt(0)
-            day_dat(log_cnt) = CInt(0)
-            hour_dat(log_cnt) = CInt(0)
-            min_dat(log_cnt) = CInt(0)
-            temp_dat(log_cnt) = CInt(0)
-            hr_dat(log_cnt) = CInt(0)
+            year_dat(log_cnt) = 0
+            month_dat(log_cnt) = 0
+            day_dat(log_cnt) = 0
+            hour_dat(log_cnt) = 0
+            min_dat(log_cnt) = 0
+            temp_dat(log_cnt) = 0
+            hr_dat(log_cnt) = 0
         Next
         logdat_num = 0
         Me.TextBox1.Text = ""
@@ -403,13 +403,13 @@ Public Class Form1
             ' ログデータ
             Dim log_cnt As Integer
             For log_cnt = 0 To logdat_num
-                year_dat(log_cnt) = CInt(0)
-                month_dat(log_cnt) = CInt(0)
-                day_dat(log_cnt) = CInt(0)
-                hour_dat(log_cnt) = CInt(0)
-                min_dat(log_cnt) = CInt(0)
-                temp_dat(log_cnt) = CInt(0)
-                hr_dat(log_cnt) = CInt(0)
+                year_dat(log_cnt) = 0
+                month_dat(log_cnt) = 0
+                day_dat(log_cnt) = 0
+                hour_dat(log_cnt) = 0
+                min_dat(log_cnt) = 0
+                temp_dat(log_cnt) = 0
+                hr_dat(log_cnt) = 0
             Next
             logdat_num = 0
 
@@ -684,7 +684,7 @@ Public Class Form1
             For log_cnt = logdat_num_dispbak To logdat_num - 1
                 ' Once logdat_num reaches logbufMAXKensuu, none of the new rows are added.
                 If logdat_num < logbufMAXKensuu Then
-                    Me.DataLogSet.DataTable1.AddDataTable1Row(CInt(year_dat(log_cnt)), CInt(month_dat(log_cnt)), CInt(day_dat(log_cnt)), CInt(hour_dat(log_cnt)), CInt(min_dat(log_cnt)), CSng(temp_dat(log_cnt)), CSng(hr_dat(log_cnt)))
+                    Me.DataLogSet.DataTable1.AddDataTable1Row(year_dat(log_cnt), month_dat(log_cnt), day_dat(log_cnt), hour_dat(log_cnt), min_dat(log_cnt), temp_dat(log_cnt), hr_dat(log_cnt))
                 End If
             Next
             DispRenew_Timer1.Enabled = False
